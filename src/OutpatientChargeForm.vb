@@ -34,7 +34,7 @@ Public Class OutpatientChargeForm
         ' padding adds nothing, so the number gets longer; above 32767 the Short assignment
         ' throws. This shows the current counter without advancing it; the number actually
         ' used is rebuilt in TextBox5_KeyDown.
-        djh = Mid(Year(Today), 3) & Month(Today).ToString("00") & Day(Today).ToString("00") & Userdm & lsh.ToString("000")
+        djh = Mid(Year(Today), 3) & Month(Today).ToString("00") & DateAndTime.Day(Today).ToString("00") & Userdm & lsh.ToString("000")
     End Sub
     Public Sub bdlist()
         ListBox1.DataSource = ResultSet.Tables("dct")
@@ -368,7 +368,7 @@ Public Class OutpatientChargeForm
 
                 Dim lsh As Short
                 lsh = ResultSet.Tables("setcode").Rows(0).Item("usernum")
-                djh = Mid(Year(Today), 3) & Month(Today).ToString("00") & Day(Today).ToString("00") & Userdm & lsh.ToString("000")
+                djh = Mid(Year(Today), 3) & Month(Today).ToString("00") & DateAndTime.Day(Today).ToString("00") & Userdm & lsh.ToString("000")
             End If
 
             Dim drMz As DataRow

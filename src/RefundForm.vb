@@ -40,7 +40,7 @@ Public Class RefundForm
         ' the year, then two-digit month and day, then U1007.
         usern = dss.Tables("setcode").Rows(0)("usernum")
         '到此处产生了一个序号，就可从里面得到用户的序号和收据号码，注意需要考虑服务器方面的处理
-        tdjh = "T" + Mid(Year(Today), 3) + Month(Today).ToString("00") + Day(Today).ToString("00") + Userdm + usern.ToString("000")
+        tdjh = "T" + Mid(Year(Today), 3) + Month(Today).ToString("00") + DateAndTime.Day(Today).ToString("00") + Userdm + usern.ToString("000")
     End Sub
 
     ''' <summary>
