@@ -26,12 +26,12 @@ Public Class frmSetSys
     ''' Clearing IsChecked makes the next Test or Save run CheckInPut again and rebuild ConnStr from
     ''' the fields.
     ''' </summary>
-    Private Sub txtUnit_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtUnit_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtUnit.TextChanged
         '用户改动了数据库连接设置，需要重新进行检测
         IsChecked = False
     End Sub
 
-    Private Sub txtUnit_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtUnit_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtUnit.KeyPress
         '用户按了回车键
         If Asc(e.KeyChar) <> 13 Then Exit Sub
         '和木有输入内容
@@ -42,7 +42,7 @@ Public Class frmSetSys
         txtServer.Select(0, txtServer.Text.Length)
     End Sub
 
-    Private Sub txtServer_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtServer_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtServer.KeyPress
         '用户按了回车键
         If Asc(e.KeyChar) <> 13 Then Exit Sub
         '和木有输入内容
@@ -52,7 +52,7 @@ Public Class frmSetSys
         txtDB.Select(0, txtDB.Text.Length)
     End Sub
 
-    Private Sub txtDB_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtDB_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtDB.KeyPress
         '用户按了回车键
         If Asc(e.KeyChar) <> 13 Then Exit Sub
         '和木有输入内容
@@ -62,7 +62,7 @@ Public Class frmSetSys
         txtUser.Select(0, txtUser.Text.Length)
     End Sub
 
-    Private Sub txtUser_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtUser_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtUser.KeyPress
         '用户按了回车键
         If Asc(e.KeyChar) <> 13 Then Exit Sub
         '和木有输入内容
@@ -72,7 +72,7 @@ Public Class frmSetSys
         txtPass.Select(0, txtPass.Text.Length)
     End Sub
 
-    Private Sub txtPass_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtPass_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtPass.KeyPress
         '用户按了回车键
         If Asc(e.KeyChar) <> 13 Then Exit Sub
         '和木有输入内容
@@ -198,22 +198,22 @@ Public Class frmSetSys
         IsChecked = True
     End Sub
 
-    Private Sub txtServer_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtServer_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtServer.TextChanged
         '用户改动了数据库连接设置，需要重新进行检测
         IsChecked = False
     End Sub
 
-    Private Sub txtDB_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtDB_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtDB.TextChanged
         '用户改动了数据库连接设置，需要重新进行检测
         IsChecked = False
     End Sub
 
-    Private Sub txtUser_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtUser_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtUser.TextChanged
         '用户改动了数据库连接设置，需要重新进行检测
         IsChecked = False
     End Sub
 
-    Private Sub txtPass_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtPass_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtPass.TextChanged
         '用户改动了数据库连接设置，需要重新进行检测
         IsChecked = False
     End Sub
