@@ -168,7 +168,7 @@ Public Class ErrorInvoicePrintForm
 
 
         e.Graphics.DrawString(ResultSet.Tables("tab").Rows(0)("valename"), New Font("楷体", 10), Brushes.Black, Int(34.8 * 8.25) + InvoiceReportPosition.X, Int(27 * 3.78) + InvoiceReportPosition.Y)
-        e.Graphics.DrawString(ResultSet.Tables("tab").Rows(0)("usertime").ToString("d"), New Font("楷体", 10), Brushes.Black, Int(49.92 * 8.25) + InvoiceReportPosition.X, Int(27 * 3.78) + InvoiceReportPosition.Y)
+        e.Graphics.DrawString(CDate(ResultSet.Tables("tab").Rows(0)("usertime")).ToString("d"), New Font("楷体", 10), Brushes.Black, Int(49.92 * 8.25) + InvoiceReportPosition.X, Int(27 * 3.78) + InvoiceReportPosition.Y)
 
         e.Graphics.DrawString(ResultSet.Tables("tab").Rows(0)("SxCode"), New Font("楷体", 10), Brushes.Black, Int(37.09 * 8.25) + InvoiceReportPosition.X, Int(81.9 * 3.78) + InvoiceReportPosition.Y)
         e.Graphics.DrawString(Userdm, New Font("楷体", 10), Brushes.Black, Int(53.12 * 8.25) + InvoiceReportPosition.X, Int(81.9 * 3.78) + InvoiceReportPosition.Y)
@@ -187,7 +187,7 @@ Public Class ErrorInvoicePrintForm
             e.Graphics.DrawString(a("yjksname"), New Font("楷体", 10), Brushes.Black, 682.6 + InvoiceReportPosition.X, 18.9 + InvoiceReportPosition.Y + Int((n * 30) * 3.78))
             e.Graphics.DrawString(a("name"), New Font("楷体", 10), Brushes.Black, 682.6 + InvoiceReportPosition.X + 20, 18.9 + InvoiceReportPosition.Y + Int((n * 30) * 3.78) + 30)
             e.Graphics.DrawString(Val(a("feepelf")).ToString("0.00"), New Font("楷体", 10), Brushes.Black, 682.6 + InvoiceReportPosition.X + 20 + 70, 18.9 + InvoiceReportPosition.Y + Int((n * 30) * 3.78) + 30)
-            e.Graphics.DrawString(ResultSet.Tables("tab").Rows(0)("usertime").ToString("d"), New Font("楷体", 10), Brushes.Black, 682.6 + InvoiceReportPosition.X, 79.38 + InvoiceReportPosition.Y + Int((n * 30) * 3.78))
+            e.Graphics.DrawString(CDate(ResultSet.Tables("tab").Rows(0)("usertime")).ToString("d"), New Font("楷体", 10), Brushes.Black, 682.6 + InvoiceReportPosition.X, 79.38 + InvoiceReportPosition.Y + Int((n * 30) * 3.78))
             e.Graphics.DrawString(Userdm, New Font("楷体", 10), Brushes.Black, 682.6 + InvoiceReportPosition.X + 20 + 70, 79.38 + InvoiceReportPosition.Y + Int((n * 30) * 3.78))
             n = n + 1
         Next
@@ -205,7 +205,9 @@ Public Class ErrorInvoicePrintForm
 
     End Sub
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
-        ' Print draws the page before returning, and closing then clears CRFee.
+        ' Print draws the page before returning, and closing then clears CRFee. Mono's preview leaves
+        ' its own controller on the document, so the printer's is set back first.
+        PrintDocument1.PrintController = New StandardPrintController
         PrintDocument1.Print()
         Me.Close()
     End Sub

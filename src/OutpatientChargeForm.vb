@@ -165,6 +165,7 @@ Public Class OutpatientChargeForm
 
                     If view.Count <> 0 Then
                         TextBox2.Text = view.Item(0).Item("Name")
+                        vw.RowFilter = view.RowFilter
                         TextBox3.Text = view.Item(0).Item("mzksname")
                         TextBox4.Focus()
                         Exit Sub
@@ -179,6 +180,7 @@ Public Class OutpatientChargeForm
 
                         If view.Count = 1 Then
                             TextBox2.Text = view.Item(0).Item("Name")
+                            vw.RowFilter = view.RowFilter
                             TextBox3.Text = view.Item(0).Item("mzksname")
                             TextBox4.Focus()
                         Else
@@ -199,6 +201,7 @@ Public Class OutpatientChargeForm
                     If view.Count <> 0 Then
                         If view.Count = 1 Then
                             TextBox2.Text = view.Item(0).Item("Name")
+                            vw.RowFilter = view.RowFilter
                             TextBox3.Text = view.Item(0).Item("mzksname")
                             TextBox4.Focus()
                         Else
@@ -260,6 +263,7 @@ Public Class OutpatientChargeForm
 
                     If view2.Count <> 0 Then
                         TextBox4.Text = view2.Item(0).Item("name")
+                        vw2.RowFilter = view2.RowFilter
                         TextBox5.Focus()
                         Exit Sub
                     End If
@@ -272,6 +276,7 @@ Public Class OutpatientChargeForm
                     If view2.Count <> 0 Then
                         If view2.Count = 1 Then
                             TextBox4.Text = view2.Item(0).Item("name")
+                            vw2.RowFilter = view2.RowFilter
                             TextBox5.Focus()
                         Else
                             ListBox4.DataSource = view2
@@ -292,6 +297,7 @@ Public Class OutpatientChargeForm
                     If view2.Count <> 0 Then
                         If view2.Count = 1 Then
                             TextBox4.Text = view2.Item(0).Item("name")
+                            vw2.RowFilter = view2.RowFilter
                             TextBox5.Focus()
                         Else
                             ListBox4.DataSource = view2
@@ -375,9 +381,8 @@ Public Class OutpatientChargeForm
             drMz = ResultSet.Tables("zw").NewRow
             drMz.Item("SxCode") = djh
             drMz.Item("Valename") = Trim(TextBox1.Text)
-            ' The doctor comes from row 0 of vw and the fee item from row 0 of vw2. These are
-            ' the views filtered by the list box Enter handlers, so those handlers decide what
-            ' is recorded.
+            ' The doctor comes from row 0 of vw and the fee item from row 0 of vw2. The lookups
+            ' and the list box Enter handlers filter them to the doctor and fee item on screen.
             drMz.Item("DctID") = vw.Item(0).Item("DctID")
             drMz.Item("MzksID") = vw.Item(0).Item("MzksID")
             drMz.Item("mzfeeid") = vw2.Item(0).Item("MZfeeid")

@@ -13,7 +13,7 @@ Public Class RefundForm
     ''' originalFees is filled in the order view yields its rows. The refund checks walk view in
     ''' that same order, so slot i pairs each row with the fee it had at lookup.
     ''' </summary>
-    Dim originalFees(3) As Long, ada3 As SqlClient.SqlDataAdapter, ada As System.Data.SqlClient.SqlDataAdapter, view As System.Data.DataView, view2 As System.Data.DataView
+    Dim originalFees(3) As Decimal, ada3 As SqlClient.SqlDataAdapter, ada As System.Data.SqlClient.SqlDataAdapter, view As System.Data.DataView, view2 As System.Data.DataView
     Dim ds2 As New DataSet, dss As New DataSet
     Private tdjh As String
 
@@ -68,7 +68,7 @@ Public Class RefundForm
     End Sub
 
     Private Sub TextBox1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox1.KeyDown
-        Dim p As DataRowView, csb As String, ii As Integer, i As Long
+        Dim p As DataRowView, csb As String, ii As Decimal, i As Long
         Try
             csb = TextBox1.Text
             ii = 0
@@ -132,7 +132,7 @@ Public Class RefundForm
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        Dim p As DataRowView, csb As String, ii As Integer, i As Long
+        Dim p As DataRowView, csb As String, ii As Decimal, i As Long
         Try
             csb = TextBox1.Text
             ii = 0
@@ -186,6 +186,7 @@ Public Class RefundForm
                 i += 1
             Next
             Dim st As String
+            GenerateRefundCode()
             '对于用户操作界面控制费用
             For Each p In view
                 ' Every unticked row gets a new CRFee row, and so does every ticked row with a

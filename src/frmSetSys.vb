@@ -118,10 +118,11 @@ Public Class frmSetSys
 
             MsgBox("您所设置的系统运行参数已经保存，它们将应用在以后的系统运行中！", MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, "【星辰软件】操作提示")
 
-            ' Closing is allowed only after both updates succeed. btnSave's DialogResult is OK, so
-            ' only from this point does its click actually close the dialog.
+            ' Closing is allowed only after both updates succeed. Mono raises Closing as soon as the
+            ' button sets DialogResult, before this handler runs, so the dialog is closed here.
             NoCloseing = False
             IsLogin = True
+            Me.Close()
         Catch ex As Exception
             MsgBox(ex.Message & ControlChars.CrLf & "数据保存失败！请检查您的操作！", MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "【星辰软件】操作提示")
         End Try
@@ -234,9 +235,10 @@ Public Class frmSetSys
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
-        ' Clears the flag before the Cancel DialogResult closes the form, so the Closing handler
-        ' lets it through.
+        ' Clears the flag, then closes: under Mono the Cancel DialogResult raises Closing before
+        ' this handler runs, while the flag still blocks it.
         NoCloseing = False
+        Me.Close()
     End Sub
 
 #End Region

@@ -30,7 +30,7 @@ Namespace Global.System.Data.OleDb
         ''' </summary>
         Public Sub Open()
             Dim file As String = DataSource(ConnectionString)
-            If Not IO.File.Exists(file) Then Throw New OleDbException("找不到文件“" & file & "”。")
+            If Not IO.File.Exists(file) Then Throw New OleDbException("找不到文件 " & file)
             Sqlite.ConnectionString = "Data Source=" & file
             Sqlite.Open()
         End Sub
