@@ -144,9 +144,16 @@ Public MustInherit Class AppTest
     End Function
 
     ''' <summary>
-    ''' The text of the first page that the PDF printer wrote since the test began.
+    ''' The first page that the PDF printer wrote since the test began shows each of these.
     ''' </summary>
-    Protected Function PrintedText() As String
+    Protected Sub AssertPrinted(ByVal ParamArray shown() As String)
+        Dim page As String = PrintedText()
+        For Each text As String In shown
+            Assert.Contains(text, page)
+        Next
+    End Sub
+
+    Private Function PrintedText() As String
         Dim output As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
         For i As Integer = 1 To 120
             Dim pdf As FileInfo = Nothing

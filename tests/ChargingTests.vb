@@ -32,6 +32,14 @@ Public Class ChargingTests
         preview.Close()
     End Sub
 
+    ''' <summary>
+    ''' The day's counter of this kind was saved: first number of today.
+    ''' </summary>
+    Private Sub AssertCountedToday(ByVal kind As String)
+        Dim counter As DataRow = Query("select * from setcode where codelb=@p0", kind).Rows(0)
+        Assert.Equal({1, Today}, New Object() {counter("usernum"), counter("zwdate")})
+    End Sub
+
     <Fact>
     Public Sub Charge_BuildsOneInvoiceOfAtMostThreeItems()
         Dim charge As New OutpatientChargeForm
@@ -80,12 +88,8 @@ Public Class ChargingTests
         Dim saved As DataTable = Query("select * from CRFee order by FeePelf")
         Assert.Equal(2, saved.Rows.Count)
         Assert.Equal(New Object() {number, "病人甲", 3, 3, 1, 12.5D, 1, 1, False, False}, New String() {"SxCode", "ValeName", "DctID", "MzksID", "MzFeeID", "FeePelf", "yjksID", "UserID", "IsJz", "IsBack"}.Select(Function(c) saved.Rows(0)(c)))
-        Dim counter As DataRow = Query("select * from setcode where codelb='mzZy'").Rows(0)
-        Assert.Equal({1, Today}, New Object() {counter("usernum"), counter("zwdate")})
-        Dim page As String = PrintedText()
-        For Each shown As String In {"病人甲", "血常规", "西药费", "42.50", GetNumTochina(42.5)}
-            Assert.Contains(shown, page)
-        Next
+        AssertCountedToday("mzZy")
+        AssertPrinted("病人甲", "血常规", "西药费", "42.50", GetNumTochina(42.5))
     End Sub
 
     <Fact>
@@ -125,12 +129,8 @@ Public Class ChargingTests
         Assert.Equal(2, Messages.Count)
         Assert.Equal({12.3D, 30D}, Query("select FeePelf from CRFee where SxCode='T261201010001' order by FeePelf").Rows.Cast(Of DataRow).Select(Function(r) CDec(r(0))))
         Assert.Equal({True, True}, Query("select IsBack from CRFee where SxCode='261201010001'").Rows.Cast(Of DataRow).Select(Function(r) CBool(r(0))))
-        Dim counter As DataRow = Query("select * from setcode where codelb='mzZt'").Rows(0)
-        Assert.Equal({1, Today}, New Object() {counter("usernum"), counter("zwdate")})
-        Dim page As String = PrintedText()
-        For Each shown As String In {"T261201010001", "12.30", "30.00", "42.30", GetNumTochina(42.3)}
-            Assert.Contains(shown, page)
-        Next
+        AssertCountedToday("mzZt")
+        AssertPrinted("T261201010001", "12.30", "30.00", "42.30", GetNumTochina(42.3))
     End Sub
 
     <Fact>
@@ -154,10 +154,7 @@ Public Class ChargingTests
         reprint.Button1.PerformClick()
         reprint.Button4.PerformClick()
         Assert.False(reprint.Visible)
-        Dim page As String = PrintedText()
-        For Each shown As String In {"病人乙", "血常规", "西药费", "42.50", GetNumTochina(42.5)}
-            Assert.Contains(shown, page)
-        Next
+        AssertPrinted("病人乙", "血常规", "西药费", "42.50", GetNumTochina(42.5))
     End Sub
 
 End Class
