@@ -10,7 +10,7 @@ Module Module1
     Public UserName As String
     Public Userdm As String
     Public UserCode As String
-    Public msum As Single
+    Public msum As Decimal
     Public ResultSet As New DataSet
     Public DataAdapter As SqlClient.SqlDataAdapter
     Public Sql As String = ""

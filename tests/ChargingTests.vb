@@ -61,23 +61,28 @@ Public Class ChargingTests
         Next
         Assert.Equal({number, number, number}, FeeTable.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("sxcode"))))
         Assert.Equal({"血常规", "胸部透视", "西药费"}, FeeTable.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("zwname"))))
-        Assert.Equal(49.75F, msum)
+        Assert.Equal(49.75D, msum)
         Assert.False(charge.TextBox5.Enabled)
         Dim rows As DataRow() = ResultSet.Tables("zw").Select("SxCode='" & number & "'")
         Assert.Equal({3, 3, 3}, rows.Select(Function(r) CInt(r("DctID"))))
         Assert.Equal({1, 3, 4}, rows.Select(Function(r) CInt(r("MzFeeID"))))
     End Sub
 
+    ''' <summary>
+    ''' With 尿常规 8.80 the total is 51.30, which a Single cannot hold exactly.
+    ''' </summary>
     <Fact>
     Public Sub Payment_RefusesTooLittleThenSavesAndPrintsTheInvoice()
         Dim charge As OutpatientChargeForm = ChargeTwoItems()
+        Type(charge.TextBox4, "XCG2")
+        Type(charge.TextBox5, "8.8")
         Dim refused As Boolean
         WhenShown(Of Form2)(Sub(payment)
-                                Assert.Equal("42.50", payment.TextBox1.Text)
-                                Type(payment.TextBox2, "40")
-                                refused = Not payment.Button1.Enabled
+                                Assert.Equal("51.30", payment.TextBox1.Text)
                                 Type(payment.TextBox2, "50")
-                                Assert.Equal("7.50", payment.TextBox3.Text)
+                                refused = Not payment.Button1.Enabled
+                                Type(payment.TextBox2, "60")
+                                Assert.Equal("8.70", payment.TextBox3.Text)
                                 WhenShown(Of PrintPreviewDialog)(AddressOf PrintFromPreview)
                                 payment.Button3.PerformClick()
                                 payment.Button1.PerformClick()
@@ -86,10 +91,10 @@ Public Class ChargingTests
         charge.Close()
         Assert.True(refused)
         Dim saved As DataTable = Query("select * from CRFee order by FeePelf")
-        Assert.Equal(2, saved.Rows.Count)
-        Assert.Equal(New Object() {number, "病人甲", 3, 3, 1, 12.5D, 1, 1, False, False}, New String() {"SxCode", "ValeName", "DctID", "MzksID", "MzFeeID", "FeePelf", "yjksID", "UserID", "IsJz", "IsBack"}.Select(Function(c) saved.Rows(0)(c)))
+        Assert.Equal(3, saved.Rows.Count)
+        Assert.Equal(New Object() {number, "病人甲", 3, 3, 2, 8.8D, 1, 1, False, False}, New String() {"SxCode", "ValeName", "DctID", "MzksID", "MzFeeID", "FeePelf", "yjksID", "UserID", "IsJz", "IsBack"}.Select(Function(c) saved.Rows(0)(c)))
         AssertCountedToday("mzZy")
-        AssertPrinted("病人甲", "血常规", "西药费", "42.50", GetNumTochina(42.5))
+        AssertPrinted("病人甲", "血常规", "尿常规", "西药费", "51.30", "伍拾壹元叁角零分")
     End Sub
 
     <Fact>
