@@ -21,21 +21,25 @@ Public Class Form1
     Private Sub mnuRefund_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRefund.Click
         Dim f As New RefundForm
         f.ShowDialog()
+        f.Dispose()
     End Sub
 
     Private Sub mnuErrorInvoice_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuErrorInvoice.Click
         Dim f As New ErrorInvoicePrintForm
         f.ShowDialog()
+        f.Dispose()
     End Sub
 
     Private Sub mnuPrnSet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPrnSet.Click
         Dim f As New frmPrnSet
         f.ShowDialog()
+        f.Dispose()
     End Sub
 
     Private Sub mnuSetSys_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSetSys.Click
         Dim f As New frmSetSys
         f.ShowDialog()
+        f.Dispose()
     End Sub
 
     Private Sub mnuExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExit.Click

@@ -471,6 +471,7 @@ Public Class OutpatientChargeForm
         jsq = 0
         Dim f As New Form2
         f.ShowDialog()
+        f.Dispose()
     End Sub
     Private Sub ListBox2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ListBox2.KeyDown
         vw.Table = ResultSet.Tables("dct")
