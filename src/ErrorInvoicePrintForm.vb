@@ -102,6 +102,8 @@ Public Class ErrorInvoicePrintForm
             Button1.Focus()
         Catch
             MsgBox("没有此发票，请继续", MsgBoxStyle.Critical, "【慧源软件】操作提示")
+            Button1.Enabled = False
+            Button4.Enabled = False
         End Try
     End Sub
 
@@ -133,6 +135,8 @@ Public Class ErrorInvoicePrintForm
             End If
         Catch
             MsgBox("没有此发票，请继续", MsgBoxStyle.Critical, "【慧源软件】操作提示")
+            Button1.Enabled = False
+            Button4.Enabled = False
         End Try
     End Sub
 
@@ -149,6 +153,7 @@ Public Class ErrorInvoicePrintForm
             Dim preview As New PrintPreviewDialog
             preview.Document = PrintDocument1
             preview.ShowDialog()
+            preview.Dispose()
         Catch
             MsgBox("无效操作，请继续", MsgBoxStyle.Critical, "【慧源软件】操作提示")
         End Try
@@ -160,10 +165,10 @@ Public Class ErrorInvoicePrintForm
     Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
         CheckConnection()
         Dim sql As String
-        ' Matches on sxcode only, with no UserID condition, and uses the text box as it reads now.
+        ' Fetches the invoice that the last lookup found, whatever the box reads now.
         sql = "select * from CRfee inner join p_FeecodeCR on CRFee.mzfeeid=P_feecodecr.mzfeeid inner join p_yjks on p_yjks.yjksid=crfee.yjksid where sxcode=@sxcode"
         Dim ads As New SqlDataAdapter(sql, AppConn)
-        ads.SelectCommand.Parameters.AddWithValue("@sxcode", TextBox1.Text)
+        ads.SelectCommand.Parameters.AddWithValue("@sxcode", view(0)("SxCode"))
         ads.Fill(ResultSet, "tab")
 
 

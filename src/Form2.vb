@@ -55,13 +55,13 @@ Public Class Form2
         Dim str1 As String
 
         str1 = GetNumTochina(msum)
-        ' Close raises Closing first, which clears FeeTable and zeroes msum before the zw rows are
-        ' rejected.
-        Me.Close()
         ResultSet.Tables("zw").RejectChanges()
         ' Steps usernum in row 0 of setcode back by one in memory only; this handler does not save
         ' setcode.
         ResultSet.Tables("setcode").Rows(0).Item("usernum") -= 1
+        ' Closing then clears FeeTable and zeroes msum; with the rows already rejected, it does not
+        ' step the counter back again.
+        Me.Close()
         kai.Activate()
     End Sub
 
@@ -74,6 +74,9 @@ Public Class Form2
         ' Reached only when Update does not throw; if it throws, the pending zw rows keep their
         ' state and Me.Close is not reached.
         ResultSet.Tables("zw").AcceptChanges()
+        ' Mono's preview leaves its own controller on the document, so the printer's is set first.
+        PrintDocument1.PrintController = New Printing.StandardPrintController
+        PrintDocument1.Print()
         Me.Close()
     End Sub
 
@@ -90,6 +93,7 @@ Public Class Form2
         pp.Document = PrintDocument1
         pp.Size = New Size(600, 529)
         pp.ShowDialog()
+        pp.Dispose()
     End Sub
 
     Private Sub PrintDocument1_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
@@ -140,6 +144,12 @@ Public Class Form2
         ' Runs on every close, so the next charge starts with an empty FeeTable and an msum of 0.
         FeeTable.Clear()
         msum = 0
+        ' Closed unsaved without 取消, by the window's close box: the rows and the number go back as
+        ' 取消 does.
+        If ResultSet.Tables("zw").GetChanges() IsNot Nothing Then
+            ResultSet.Tables("zw").RejectChanges()
+            ResultSet.Tables("setcode").Rows(0).Item("usernum") -= 1
+        End If
     End Sub
 
 

@@ -72,12 +72,13 @@ Public Class RefundForm
         Try
             csb = TextBox1.Text
             ii = 0
-            If e.KeyCode = 13 Then                           'ENTER VALUE
+            If e.KeyCode = 13 And Button1.Enabled Then       'ENTER VALUE
                 view.Table = ResultSet.Tables("CRFeeT")
                 ' Only rows loaded at form load (isjz=0, isback=0) can match. An invoice that
                 ' is already refunded or posted is reported as not found.
                 view.RowFilter = "SxCode='" & csb & "'"      '此时可以打印的了
                 If view.Count <> 0 Then
+                    ReDim originalFees(view.Count - 1)
                     i = 0
                     For Each p In view
                         originalFees(i) = p("feepelf")
@@ -94,8 +95,8 @@ Public Class RefundForm
                     Button3.Enabled = True
                     Button4.Enabled = True
                     Button3.Focus()
-                    ' Lookup stays disabled after a hit, so the fees captured in originalFees
-                    ' match the rows on screen.
+                    ' Lookup, by this button or by Enter, stays disabled after a hit, so the fees
+                    ' captured in originalFees match the rows on screen.
                     Button1.Enabled = False
                 Else
                     MsgBox("无此发票，请继续", , "【慧源软件】操作提示")
@@ -143,6 +144,7 @@ Public Class RefundForm
                 TextBox2.Text = view.Item(0)("ValeName")
                 view2.RowFilter = "MzksID=" & view.Item(0)("MzksID")
                 TextBox3.Text = view2.Item(0)("MzksName")
+                ReDim originalFees(view.Count - 1)
                 i = 0
                 For Each p In view
                     originalFees(i) = p("feepelf")
@@ -181,6 +183,7 @@ Public Class RefundForm
                 If originalFees(i) < p("feepelf") Then
                     MsgBox("您输入的一项退款金额大于预先输入金额，请从新输入", , "【慧源软件】操作提示")
                     view.Table.RejectChanges()
+                    AppConn.Close()
                     Exit Sub                        '对于输入错误的数据进行控制
                 End If
                 i += 1
@@ -219,8 +222,12 @@ Public Class RefundForm
             ' This runs after the inserts. The new rows' codes start with T, so they do not
             ' match this SxCode and keep IsBack=0.
             csb = New SqlClient.SqlCommand(str, AppConn)
-            csb.Parameters.AddWithValue("@SxCode", TextBox1.Text.Trim)
+            csb.Parameters.AddWithValue("@SxCode", view.Item(0)("SxCode"))
             csb.ExecuteNonQuery()
+            ' The receipt is printed while view still holds the refunded rows. Mono's preview leaves
+            ' its own controller on the document, so the printer's is set first.
+            PrintDocument1.PrintController = New Printing.StandardPrintController
+            PrintDocument1.Print()
             ' Closing clears CRFeeT and saves the receipt counter.
             Me.Close()
         Else
@@ -251,12 +258,12 @@ Public Class RefundForm
             sum += q("FeePelf")
         Next
         Call CheckConnection()
-        ts = "T" & TextBox1.Text.Trim
-        ' The query uses the typed invoice code, and ts is only printed. Rows(0) below needs
+        ts = "T" & view.Item(0)("SxCode")
+        ' The query uses the looked-up invoice code, and ts is only printed. Rows(0) below needs
         ' at least one row that also matches p_yjks.
         sk = "select * from CRfee inner join p_FeecodeCR on CRFee.mzfeeid=P_feecodecr.mzfeeid inner join p_yjks on p_yjks.yjksid=crfee.yjksid where sxcode=@sxcode"
         ada2 = New SqlClient.SqlDataAdapter(sk, AppConn)
-        ada2.SelectCommand.Parameters.AddWithValue("@sxcode", TextBox1.Text.Trim)
+        ada2.SelectCommand.Parameters.AddWithValue("@sxcode", view.Item(0)("SxCode"))
         ' Rows go into ResultSet's tab table. That table is cleared at the end of the page so
         ' a second preview or print does not stack them.
         ada2.Fill(ResultSet, "tab")
@@ -317,6 +324,7 @@ Public Class RefundForm
                 Dim dlg As New PrintPreviewDialog      '注意使用时取消其中的status等属性
                 dlg.Document = PrintDocument1
                 dlg.ShowDialog()
+                dlg.Dispose()
             Else
                 MsgBox("没有要退的款项,请选择要退款项目", , "【慧源软件】操作提示")
             End If

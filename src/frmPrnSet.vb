@@ -19,6 +19,7 @@ Public Class frmPrnSet
         OleConn.Open()
         OleAdp = New OleDb.OleDbDataAdapter("Select * From ReportSet", OleStrCon)
         OleAdp.Fill(DstPara, "RePortSet")
+        OleConn.Close()
         Me.lstRpts.DataSource = DstPara.Tables("RePortSet")
         Me.lstRpts.DisplayMember = "RptName"
         Me.lstRpts.ValueMember = "RptID"

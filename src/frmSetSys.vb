@@ -180,7 +180,8 @@ Public Class frmSetSys
 
         '设置数据库连接字符串，并连接数据库测试
         Try
-            ' The opened connection is kept in AppConn.
+            ' The opened connection is kept in AppConn, and the one it held before is closed.
+            AppConn.Close()
             AppConn = New SqlConnection(ConnStr)
             AppConn.Open()
             MsgBox("系统数据库连接测试成功! 请单击（保存）按钮对您的设置进行保存！", MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation)

@@ -23,12 +23,13 @@ Public Class ChargingTests
     End Function
 
     ''' <summary>
-    ''' The print button of the preview: in Mono it only writes "do print here", so this prints the
-    ''' previewed document on the printer as the button does on .NET.
+    ''' Lets the preview draw its page, then closes it.
     ''' </summary>
-    Private Shared Sub PrintFromPreview(ByVal preview As PrintPreviewDialog)
-        preview.Document.PrintController = New Printing.StandardPrintController
-        preview.Document.Print()
+    Private Shared Sub ClosePreview(ByVal preview As PrintPreviewDialog)
+        For i As Integer = 1 To 20
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Next
         preview.Close()
     End Sub
 
@@ -83,7 +84,7 @@ Public Class ChargingTests
                                 refused = Not payment.Button1.Enabled
                                 Type(payment.TextBox2, "60")
                                 Assert.Equal("8.70", payment.TextBox3.Text)
-                                WhenShown(Of PrintPreviewDialog)(AddressOf PrintFromPreview)
+                                WhenShown(Of PrintPreviewDialog)(AddressOf ClosePreview)
                                 payment.Button3.PerformClick()
                                 payment.Button1.PerformClick()
                             End Sub)
@@ -107,6 +108,12 @@ Public Class ChargingTests
         charge.Button2.PerformClick()
         Assert.Equal(0, ResultSet.Tables("setcode").Rows(0)("usernum"))
         charge.Close()
+        ' The window's close box, before any payment, drops the invoice the same way.
+        charge = ChargeTwoItems()
+        WhenShown(Of Form2)(Sub(payment) payment.Close())
+        charge.Button2.PerformClick()
+        Assert.Equal(0, ResultSet.Tables("setcode").Rows(0)("usernum"))
+        charge.Close()
         Assert.Equal(0, Query("select * from CRFee").Rows.Count)
     End Sub
 
@@ -122,13 +129,15 @@ Public Class ChargingTests
         Dim first As DataRow = ResultSet.Tables("CRFeeT").Select("SxCode='261201010001' and MzFeeID=1")(0)
         first("IsBack") = True
         first("FeePelf") = 20D
+        Key(refund.TextBox1, Keys.Enter)
         refund.Button3.PerformClick()
         Assert.Contains("退款金额大于预先输入金额", Messages(1))
         Assert.Equal({False, 12.5D}, New Object() {first("IsBack"), first("FeePelf")})
 
         first("IsBack") = True
         first("FeePelf") = 12.3D
-        WhenShown(Of PrintPreviewDialog)(AddressOf PrintFromPreview)
+        refund.TextBox1.Text = "261201010009"
+        WhenShown(Of PrintPreviewDialog)(AddressOf ClosePreview)
         refund.Button4.PerformClick()
         refund.Button3.PerformClick()
         Assert.Equal(2, Messages.Count)
@@ -136,6 +145,14 @@ Public Class ChargingTests
         Assert.Equal({True, True}, Query("select IsBack from CRFee where SxCode='261201010001'").Rows.Cast(Of DataRow).Select(Function(r) CBool(r(0))))
         AssertCountedToday("mzZt")
         AssertPrinted("T261201010001", "12.30", "30.00", "42.30", GetNumTochina(42.3))
+
+        ' An invoice of five rows, as another station may have written it.
+        Invoice("261201010002", 1, 1D, 2D, 3D)
+        Invoice("261201010002", 1, 4D, 5D)
+        refund = New RefundForm
+        refund.Show()
+        Type(refund.TextBox1, "261201010002")
+        Assert.Equal((15D).ToString("c"), refund.TextBox4.Text)
     End Sub
 
     <Fact>
@@ -145,17 +162,15 @@ Public Class ChargingTests
         Dim reprint As New ErrorInvoicePrintForm
         reprint.Show()
         Type(reprint.TextBox1, "261201020001")
+        Type(reprint.TextBox1, "261201010001")
         Type(reprint.TextBox1, "261201010009")
         Assert.Equal(2, Messages.Where(Function(m) m.Contains("没有此发票")).Count())
+        Assert.False(reprint.Button1.Enabled Or reprint.Button4.Enabled)
         Type(reprint.TextBox1, "261201010001")
         Assert.Equal({"病人乙", "内科", (42.5D).ToString("c")}, {reprint.TextBox2.Text, reprint.TextBox3.Text, reprint.TextBox4.Text})
-        WhenShown(Of PrintPreviewDialog)(Sub(preview)
-                                             For i As Integer = 1 To 20
-                                                 Application.DoEvents()
-                                                 Threading.Thread.Sleep(20)
-                                             Next
-                                             preview.Close()
-                                         End Sub)
+        ' Edited after the lookup, the box no longer decides which invoice is printed.
+        reprint.TextBox1.Text = "261201020001"
+        WhenShown(Of PrintPreviewDialog)(AddressOf ClosePreview)
         reprint.Button1.PerformClick()
         reprint.Button4.PerformClick()
         Assert.False(reprint.Visible)

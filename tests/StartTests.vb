@@ -101,6 +101,7 @@ Public Class StartTests
     <Fact>
     Public Sub GetNumTochina_WritesAmountsInCapitals()
         Assert.Equal("壹拾贰元伍角零分", GetNumTochina(12.5))
+        Assert.Equal("壹拾贰元叁角伍分", GetNumTochina(12.345))
         Assert.StartsWith("负", GetNumTochina(-12.5))
         Assert.Equal("数据太大超过一拾亿元。", GetNumTochina(1000000000))
     End Sub
