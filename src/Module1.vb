@@ -80,11 +80,11 @@ Module Module1
             ' Works on the digits of the amount in whole fen (12.345 is taken as 1235), rightmost
             ' first; each digit takes the unit at its distance from the right. For 12.5, "1250" gives
             ' 壹拾贰元伍角零分, and zero digits are kept, not merged.
-            Dim fen As String = CStr(LTrim(Str(Math.Round(nNum * 100, MidpointRounding.AwayFromZero))))
+            Dim fen As String = LTrim(Str(Math.Round(nNum * 100, MidpointRounding.AwayFromZero)))
             For i = Len(fen) To 1 Step -1
                 numlastl = Mid(fen, i, 1)
-                Chinanum = Mid(numl, Val(numlastl) * 1 + 1, 1)
-                GetNumTochina = Chinanum + Mid(danwei, (Len(fen) - i) * 1 + 1, 1) + GetNumTochina
+                Chinanum = Mid(numl, Val(numlastl) + 1, 1)
+                GetNumTochina = Chinanum + Mid(danwei, Len(fen) - i + 1, 1) + GetNumTochina
             Next
             ' A negative amount's "-" becomes 零 plus one unit at the front; cutting two characters
             ' replaces that pair with 负.
