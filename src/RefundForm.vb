@@ -27,7 +27,7 @@ Public Class RefundForm
     ''' </summary>
     Sub GenerateRefundCode()
         '退单的时候要自动生成退单的收据号码
-        Dim h As String, usern As Short, i As Integer, j As Integer
+        Dim usern As Short
         ' The counter restarts at 1 on the first refund code of a new day. Otherwise it keeps
         ' counting up from the stored value.
         If dss.Tables("setcode").Rows(0)("zwdate") = Today Then
@@ -68,21 +68,21 @@ Public Class RefundForm
     End Sub
 
     Private Sub TextBox1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox1.KeyDown
-        Dim p As DataRowView, csb As String, ii As Decimal, i As Long
+        Dim p As DataRowView, sxcode As String, sum As Decimal, i As Long
         Try
-            csb = TextBox1.Text
-            ii = 0
-            If e.KeyCode = 13 And Button1.Enabled Then       'ENTER VALUE
+            sxcode = TextBox1.Text
+            sum = 0
+            If e.KeyCode = Keys.Enter And Button1.Enabled Then       'ENTER VALUE
                 view.Table = ResultSet.Tables("CRFeeT")
                 ' Only rows loaded at form load (isjz=0, isback=0) can match. An invoice that
                 ' is already refunded or posted is reported as not found.
-                view.RowFilter = "SxCode='" & csb & "'"      '此时可以打印的了
+                view.RowFilter = "SxCode='" & sxcode & "'"      '此时可以打印的了
                 If view.Count <> 0 Then
                     ReDim originalFees(view.Count - 1)
                     i = 0
                     For Each p In view
                         originalFees(i) = p("feepelf")
-                        ii += p("FeePelf")
+                        sum += p("FeePelf")
                         i += 1
                     Next
                     TextBox2.Text = view.Item(0)("ValeName")
@@ -90,7 +90,7 @@ Public Class RefundForm
                     ' error message.
                     view2.RowFilter = "MzksID=" & view.Item(0)("MzksID")
                     TextBox3.Text = view2.Item(0)("MzksName")
-                    TextBox4.Text = ii.ToString("c")
+                    TextBox4.Text = sum.ToString("c")
                     DataGrid1.DataSource = view
                     Button3.Enabled = True
                     Button4.Enabled = True
@@ -133,13 +133,13 @@ Public Class RefundForm
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        Dim p As DataRowView, csb As String, ii As Decimal, i As Long
+        Dim p As DataRowView, sxcode As String, sum As Decimal, i As Long
         Try
-            csb = TextBox1.Text
-            ii = 0
+            sxcode = TextBox1.Text
+            sum = 0
             'ENTER VALUE
             view.Table = ResultSet.Tables("CRFeeT")
-            view.RowFilter = "SxCode='" & csb & "'"      '此时可以打印的了
+            view.RowFilter = "SxCode='" & sxcode & "'"      '此时可以打印的了
             If view.Count <> 0 Then
                 TextBox2.Text = view.Item(0)("ValeName")
                 view2.RowFilter = "MzksID=" & view.Item(0)("MzksID")
@@ -148,10 +148,10 @@ Public Class RefundForm
                 i = 0
                 For Each p In view
                     originalFees(i) = p("feepelf")
-                    ii += p("FeePelf")
+                    sum += p("FeePelf")
                     i += 1
                 Next
-                TextBox4.Text = ii.ToString("c")
+                TextBox4.Text = sum.ToString("c")
                 DataGrid1.DataSource = view
                 view.AllowNew = False
                 view.AllowDelete = False
@@ -170,11 +170,11 @@ Public Class RefundForm
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click     '点击执行按钮
         CheckConnection()
-        Dim da As New DataView(ResultSet.Tables("CRFeeT")), str As String, csb As SqlClient.SqlCommand, p As DataRowView
+        Dim ticked As New DataView(ResultSet.Tables("CRFeeT")), str As String, command As SqlClient.SqlCommand, p As DataRowView
         ' The count covers the whole CRFeeT table. Rows were loaded with isback=0, so only
         ' ticks made on this form count.
-        str = "" : da.RowFilter = "IsBack=" & 1
-        If da.Count <> 0 Then           '当可以退费时
+        str = "" : ticked.RowFilter = "IsBack=" & 1
+        If ticked.Count <> 0 Then           '当可以退费时
             Dim i As Long
             i = 0
             For Each p In view
@@ -200,20 +200,20 @@ Public Class RefundForm
                     ' the receipt number.
                     st = "T" & p("sxcode")
                     str = "Insert into CRFee(SxCode,valename,DctID,MzksID,MzFeeID,FeePelf,yjksID,userid,usertime,Isjz,yearmonth) values(@SxCode,@valename,@dctid,@mzksID,@mzfeeid,@Feepelf,@yjksid,@userid,@usertime,0,@yearmonth)"
-                    csb = New SqlClient.SqlCommand(str, AppConn)
-                    csb.Parameters.AddWithValue("@SxCode", st)
-                    csb.Parameters.AddWithValue("@valename", p("valename"))
-                    csb.Parameters.AddWithValue("@dctid", p("dctid"))
-                    csb.Parameters.AddWithValue("@mzksID", p("mzksID"))
-                    csb.Parameters.AddWithValue("@mzfeeid", p("mzfeeid"))
+                    command = New SqlClient.SqlCommand(str, AppConn)
+                    command.Parameters.AddWithValue("@SxCode", st)
+                    command.Parameters.AddWithValue("@valename", p("valename"))
+                    command.Parameters.AddWithValue("@dctid", p("dctid"))
+                    command.Parameters.AddWithValue("@mzksID", p("mzksID"))
+                    command.Parameters.AddWithValue("@mzfeeid", p("mzfeeid"))
                     ' FeePelf is the amount as edited in the grid. All other columns are
                     ' copied from the original row except usertime.
-                    csb.Parameters.AddWithValue("@Feepelf", p("Feepelf"))
-                    csb.Parameters.AddWithValue("@yjksid", p("yjksid"))
-                    csb.Parameters.AddWithValue("@userid", p("userid"))
-                    csb.Parameters.AddWithValue("@usertime", Now)
-                    csb.Parameters.AddWithValue("@yearmonth", p("yearmonth"))
-                    csb.ExecuteNonQuery()
+                    command.Parameters.AddWithValue("@Feepelf", p("Feepelf"))
+                    command.Parameters.AddWithValue("@yjksid", p("yjksid"))
+                    command.Parameters.AddWithValue("@userid", p("userid"))
+                    command.Parameters.AddWithValue("@usertime", Now)
+                    command.Parameters.AddWithValue("@yearmonth", p("yearmonth"))
+                    command.ExecuteNonQuery()
                 End If
             Next
             '将退的费用写入返回的小票中然后写入数据库
@@ -221,9 +221,9 @@ Public Class RefundForm
             str = "update CRFee set  IsBack=1 where SxCode=@SxCode"
             ' This runs after the inserts. The new rows' codes start with T, so they do not
             ' match this SxCode and keep IsBack=0.
-            csb = New SqlClient.SqlCommand(str, AppConn)
-            csb.Parameters.AddWithValue("@SxCode", view.Item(0)("SxCode"))
-            csb.ExecuteNonQuery()
+            command = New SqlClient.SqlCommand(str, AppConn)
+            command.Parameters.AddWithValue("@SxCode", view.Item(0)("SxCode"))
+            command.ExecuteNonQuery()
             ' The receipt is printed while view still holds the refunded rows. Mono's preview leaves
             ' its own controller on the document, so the printer's is set first.
             PrintDocument1.PrintController = New Printing.StandardPrintController
@@ -252,7 +252,7 @@ Public Class RefundForm
     ''' sum uses the amounts now in view, i.e. the edited refund amounts, not the stored ones.
     ''' </summary>
     Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
-        Dim ada2 As SqlClient.SqlDataAdapter, i As Short, ds2 As DataRow, p As DataRowView, q As DataRowView
+        Dim ada2 As SqlClient.SqlDataAdapter, i As Short, row As DataRow, p As DataRowView, q As DataRowView
         Dim ts As String, sk As String, sum As Double
         For Each q In view
             sum += q("FeePelf")
@@ -273,13 +273,13 @@ Public Class RefundForm
         e.Graphics.DrawString(Userdm, New Font("楷体", 10), Brushes.Black, Int(438.48) + InvoiceReportPosition.X, Int(309.96) + InvoiceReportPosition.Y)
         e.Graphics.DrawString(Userdm, New Font("楷体", 10), Brushes.Black, Int(570.78) + InvoiceReportPosition.X, Int(309.96) + InvoiceReportPosition.Y)
         i = 0
-        For Each ds2 In ResultSet.Tables("tab").Rows
+        For Each row In ResultSet.Tables("tab").Rows
             ' Item row i sits at Int((40 + i*10) * 3.78) plus the offset. For example, i=0
             ' gives 151 and i=1 gives 189.
-            e.Graphics.DrawString(ds2("name"), New Font("楷体", 10), Brushes.Black, Int(287.28) + InvoiceReportPosition.X + 20, Int((40 + (i * 10)) * 3.78) + InvoiceReportPosition.Y)
-            e.Graphics.DrawString(ds2("name"), New Font("楷体", 10), Brushes.Black, 30 + InvoiceReportPosition.X, Int((40 + (i * 10)) * 3.78) + InvoiceReportPosition.Y)
-            e.Graphics.DrawString(ds2("yjksname"), New Font("楷体", 10), Brushes.Black, 682.6 + InvoiceReportPosition.X, 18.9 + InvoiceReportPosition.Y + Int(((i * 30)) * 3.78))
-            e.Graphics.DrawString(ds2("name"), New Font("楷体", 10), Brushes.Black, 682.6 + InvoiceReportPosition.X + 20, 18.9 + InvoiceReportPosition.Y + Int(((i * 30)) * 3.78) + 30)
+            e.Graphics.DrawString(row("name"), New Font("楷体", 10), Brushes.Black, Int(287.28) + InvoiceReportPosition.X + 20, Int((40 + (i * 10)) * 3.78) + InvoiceReportPosition.Y)
+            e.Graphics.DrawString(row("name"), New Font("楷体", 10), Brushes.Black, 30 + InvoiceReportPosition.X, Int((40 + (i * 10)) * 3.78) + InvoiceReportPosition.Y)
+            e.Graphics.DrawString(row("yjksname"), New Font("楷体", 10), Brushes.Black, 682.6 + InvoiceReportPosition.X, 18.9 + InvoiceReportPosition.Y + Int(((i * 30)) * 3.78))
+            e.Graphics.DrawString(row("name"), New Font("楷体", 10), Brushes.Black, 682.6 + InvoiceReportPosition.X + 20, 18.9 + InvoiceReportPosition.Y + Int(((i * 30)) * 3.78) + 30)
             e.Graphics.DrawString(DateString, New Font("楷体", 10), Brushes.Black, 682.6 + InvoiceReportPosition.X, 79.38 + InvoiceReportPosition.Y + Int(((i * 30)) * 3.78))
             e.Graphics.DrawString(Userdm, New Font("楷体", 10), Brushes.Black, 682.6 + InvoiceReportPosition.X + 20 + 70, 79.38 + InvoiceReportPosition.Y + Int(((i * 30)) * 3.78))
             i += 1
@@ -304,13 +304,13 @@ Public Class RefundForm
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
         Try
             CheckConnection()
-            Dim csb As SqlClient.SqlCommand, p As DataRowView
+            Dim p As DataRowView
             '退的金额时判是否到剩余的金额内部不
-            Dim da As New DataView(ResultSet.Tables("CRFeeT")), str As String        '选择没有退款的数据表
+            Dim ticked As New DataView(ResultSet.Tables("CRFeeT")), str As String        '选择没有退款的数据表
             ' This applies the same tick and amount checks as Button3, but only previews;
             ' nothing is written to the database.
-            str = "" : da.RowFilter = "IsBack=" & 1
-            If da.Count <> 0 Then        '当可以退费时
+            str = "" : ticked.RowFilter = "IsBack=" & 1
+            If ticked.Count <> 0 Then        '当可以退费时
                 Dim i As Long
                 i = 0
                 For Each p In view
