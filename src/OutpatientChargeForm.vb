@@ -67,14 +67,14 @@ Public Class OutpatientChargeForm
         DCName.MappingName = "valename"
         DCName.HeaderText = "病人姓名"
 
-        Dim Mzksname As New DataGridTextBoxColumn
-        Mzksname.MappingName = "zwname"
-        Mzksname.HeaderText = "费用名称"
+        Dim dcZwname As New DataGridTextBoxColumn
+        dcZwname.MappingName = "zwname"
+        dcZwname.HeaderText = "费用名称"
 
-        Dim fenming As New DataGridTextBoxColumn
-        fenming.MappingName = "money"
-        fenming.HeaderText = "费用金额"
-        fenming.Format = "C"
+        Dim dcMoney As New DataGridTextBoxColumn
+        dcMoney.MappingName = "money"
+        dcMoney.HeaderText = "费用金额"
+        dcMoney.Format = "C"
 
         Dim yjksname As New DataGridTextBoxColumn
         yjksname.MappingName = "yjksName"
@@ -87,8 +87,8 @@ Public Class OutpatientChargeForm
 
         tablestyle.GridColumnStyles.Add(dcSxcode)
         tablestyle.GridColumnStyles.Add(DCName)
-        tablestyle.GridColumnStyles.Add(Mzksname)
-        tablestyle.GridColumnStyles.Add(fenming)
+        tablestyle.GridColumnStyles.Add(dcZwname)
+        tablestyle.GridColumnStyles.Add(dcMoney)
         tablestyle.GridColumnStyles.Add(yjksname)
         tablestyle.GridColumnStyles.Add(czsj)
         'add to the DataGrid
@@ -123,15 +123,14 @@ Public Class OutpatientChargeForm
         msum = 0
 
         '创建数据列
-        Dim dclm As New DataColumn
         ' FeeTable columns are added on every load. The Closing handler clears them so the
         ' next load does not fail on duplicate column names.
-        dclm = FeeTable.Columns.Add("sxcode", System.Type.GetType("System.String"))
-        dclm = FeeTable.Columns.Add("valename", System.Type.GetType("System.String"))
-        dclm = FeeTable.Columns.Add("zwname", System.Type.GetType("System.String"))
-        dclm = FeeTable.Columns.Add("money", System.Type.GetType("System.Decimal"))
-        dclm = FeeTable.Columns.Add("yjksname", System.Type.GetType("System.String"))
-        dclm = FeeTable.Columns.Add("usertime", System.Type.GetType("System.String"))
+        FeeTable.Columns.Add("sxcode", System.Type.GetType("System.String"))
+        FeeTable.Columns.Add("valename", System.Type.GetType("System.String"))
+        FeeTable.Columns.Add("zwname", System.Type.GetType("System.String"))
+        FeeTable.Columns.Add("money", System.Type.GetType("System.Decimal"))
+        FeeTable.Columns.Add("yjksname", System.Type.GetType("System.String"))
+        FeeTable.Columns.Add("usertime", System.Type.GetType("System.String"))
 
         BindFeeGrid()
 
