@@ -52,9 +52,6 @@ Public Class Form2
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-        Dim str1 As String
-
-        str1 = GetNumTochina(msum)
         ResultSet.Tables("zw").RejectChanges()
         ' Steps usernum in row 0 of setcode back by one in memory only; this handler does not save
         ' setcode.
