@@ -25,17 +25,17 @@ Public Class ErrorInvoicePrintForm
         Dim ts1 As New DataGridTableStyle
         ts1.MappingName = "CRFee"
 
-        Dim ts2 As New DataGridTextBoxColumn
-        ts2.MappingName = "Name"
-        ts2.HeaderText = "费用名称"
-        ts2.Width = 200
-        Dim ts3 As New DataGridTextBoxColumn
-        ts3.MappingName = "FeePelf"
-        ts3.HeaderText = "费用金额"
-        ts3.Format = "C"
-        ts3.Width = 200
-        ts1.GridColumnStyles.Add(ts2)
-        ts1.GridColumnStyles.Add(ts3)
+        Dim cs1 As New DataGridTextBoxColumn
+        cs1.MappingName = "Name"
+        cs1.HeaderText = "费用名称"
+        cs1.Width = 200
+        Dim cs2 As New DataGridTextBoxColumn
+        cs2.MappingName = "FeePelf"
+        cs2.HeaderText = "费用金额"
+        cs2.Format = "C"
+        cs2.Width = 200
+        ts1.GridColumnStyles.Add(cs1)
+        ts1.GridColumnStyles.Add(cs2)
         DataGrid1.TableStyles.Add(ts1)
     End Sub
 
