@@ -49,7 +49,7 @@ Public Class frmPrnSet
             OleAdp.Update(DstPara.Tables("ReportSet"))
             DstPara.Tables("ReportSet").AcceptChanges()
         Catch ex As Exception
-            MsgBox("系统出现运行错误，错误信息是：" & ex.Message, MsgBoxStyle.Critical, "【示例系统】操作提示")
+            MsgBox(ErrTitle & ex.Message, MsgBoxStyle.Critical, "【示例系统】操作提示")
         End Try
         Me.Close()
     End Sub
