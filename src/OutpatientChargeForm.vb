@@ -187,6 +187,7 @@ Public Class OutpatientChargeForm
                             ListBox2.DisplayMember = "Name"
                             ListBox2.ValueMember = "DctID"
                             ListBox2.Visible = True
+                            ListBox2.SelectedIndex = 0
                             ListBox2.Focus()
                         End If
                         Exit Sub
@@ -208,6 +209,7 @@ Public Class OutpatientChargeForm
                             ListBox2.DisplayMember = "Name"
                             ListBox2.ValueMember = "DctID"
                             ListBox2.Visible = True
+                            ListBox2.SelectedIndex = 0
                             ListBox2.Focus()
                         End If
                     Else
@@ -282,6 +284,7 @@ Public Class OutpatientChargeForm
                             ListBox4.DisplayMember = "Name"
                             ListBox4.ValueMember = "MzFeeID"
                             ListBox4.Visible = True
+                            ListBox4.SelectedIndex = 0
                             ListBox4.Focus()
                         End If
                         Exit Sub
@@ -303,6 +306,7 @@ Public Class OutpatientChargeForm
                             ListBox4.DisplayMember = "Name"
                             ListBox4.ValueMember = "MzFeeID"
                             ListBox4.Visible = True
+                            ListBox4.SelectedIndex = 0
                             ListBox4.Focus()
 
                         End If

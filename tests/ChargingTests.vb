@@ -70,6 +70,27 @@ Public Class ChargingTests
     End Sub
 
     ''' <summary>
+    ''' A list opened again, after a one-match lookup has emptied its view, picks its first row on
+    ''' Enter, as the cashier sees it highlighted.
+    ''' </summary>
+    <Fact>
+    Public Sub Charge_ListOpenedAfterAnotherLookupPicksItsFirstRow()
+        Dim charge As New OutpatientChargeForm
+        charge.Show()
+        Type(charge.TextBox1, "病人甲")
+        For Each doctor As String In {"ZM", "ll", "ZM"}
+            Type(charge.TextBox2, doctor)
+        Next
+        Key(charge.ListBox2, Keys.Enter)
+        Assert.Equal({"张明", "内科"}, {charge.TextBox2.Text, charge.TextBox3.Text})
+        For Each fee As String In {"XCG", "XYF", "XCG"}
+            Type(charge.TextBox4, fee)
+        Next
+        Key(charge.ListBox4, Keys.Enter)
+        Assert.Equal("血常规", charge.TextBox4.Text)
+    End Sub
+
+    ''' <summary>
     ''' With 尿常规 8.80 the total is 51.30, which a Single cannot hold exactly.
     ''' </summary>
     <Fact>
